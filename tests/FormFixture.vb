@@ -80,6 +80,16 @@ Public MustInherit Class FormFixture
         Return texts
     End Function
 
+    ''' <summary>Lets the form run until the condition holds, for at most three seconds.</summary>
+    Protected Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
+        Dim watch = Stopwatch.StartNew()
+        Do Until condition() OrElse watch.ElapsedMilliseconds > 3000
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Return condition()
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Form Is Nothing Then Return
         If Form.btnConnect.Text = "Connected" Then Form.btnConnect.PerformClick()
