@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Public Class Form1
 
 
-    Private Declare Function LoadLibrary Lib "kernel32" Alias "LoadLibraryA" (ByVal lpLibFileName As String) As Long
+    Private Declare Function LoadLibrary Lib "kernel32" Alias "LoadLibraryA" (ByVal lpLibFileName As String) As IntPtr
 
     'AHID.DLL DECLARATIONS
     <DllImport("AHid.dll", EntryPoint:="AHid_Init", CallingConvention:=CallingConvention.Cdecl)>
@@ -443,6 +443,11 @@ Public Class Form1
             ' for this controller is set to "False", and the form stays locked.
             If _connected1 = False Or _connected2 = False Then
                 MessageBox.Show("No IxreVex Controller Detected.", AppName, MessageBoxButtons.OK)
+                AHid_Deregister(_OBS_OUT_PIPE)
+                _OBS_OUT_PIPE = 0
+                AHid_Deregister(_OBS_IN_PIPE)
+                _OBS_IN_PIPE = 0
+                btnConnect.Text = "Connect"
                 isconnected = False
                 btnExit.Visible = True
                 rdoDC1.Enabled = True
@@ -471,11 +476,18 @@ Public Class Form1
             _write1 = AHid_Write(_OBS_OUT_PIPE, BufferOut, _repSize1, written)
             emptybuffer()
             ' DoEvents keeps the message pump running so AHID_DATARECEIVED can reach WndProc and
-            ' set RespCode. Without it this loop would spin forever. It has no time limit, so the
-            ' device must answer 199.
-            Do Until RespCode = 199
+            ' set RespCode. Without it this loop would spin forever. The device answers 199 at
+            ' once, so a controller that has not answered within five seconds is disconnected again.
+            Dim waited As Stopwatch = Stopwatch.StartNew()
+            Do Until RespCode = 199 Or waited.ElapsedMilliseconds > 5000
                 Application.DoEvents()
+                Threading.Thread.Sleep(10)
             Loop
+            If RespCode <> 199 Then
+                btnConnect_Click(sender, e)
+                MessageBox.Show("Error communicating with device.", AppName, MessageBoxButtons.OK)
+                Exit Sub
+            End If
 
 
             EnableFormControls()
@@ -880,6 +892,11 @@ Public Class Form1
             Exit Sub
         Else
 
+            ' The step count goes into one byte, so it is checked before anything changes.
+            If Not IsNumeric(txtSteps.Text) OrElse CInt(txtSteps.Text) < 0 OrElse CInt(txtSteps.Text) > 255 Then
+                MessageBox.Show("Ensure value in steps field is a numeric value between 1 and 255.", AppName, MessageBoxButtons.OK)
+                Exit Sub
+            End If
             ' The timer is stopped and the button disabled so that neither a tick nor a second
             ' click can start another move while DoEvents runs the wait loop.
             tmr_ascom.Stop()
@@ -912,13 +929,19 @@ Public Class Form1
             fillbuffer(80, 0, Val(Me.txtSteps.Text), freq, fspeed, swap)
             _write1 = AHid_Write(_OBS_OUT_PIPE, BufferOut, _repSize1, written)
             emptybuffer()
-            Do Until RespCode = 33
+            ' A command that could not be written, as to an unplugged controller, gets no reply.
+            Do Until RespCode = 33 Or _write1 <> AHID_OK
                 Application.DoEvents()
+                Threading.Thread.Sleep(10)
             Loop
 
-            ' For example, current 5000 with 10 steps gives 4990. CInt throws if either text box
+            ' For example, current 5000 with 10 steps gives 4990. CInt throws if Current Position
             ' holds text that is not numeric.
-            txtCurrent.Text = CStr(CInt(txtCurrent.Text) - CInt(txtSteps.Text))
+            If _write1 <> AHID_OK Then
+                MessageBox.Show("Error communicating with device.", AppName, MessageBoxButtons.OK)
+            Else
+                txtCurrent.Text = CStr(CInt(txtCurrent.Text) - CInt(txtSteps.Text))
+            End If
            If controller = 1 Then
                 AP.WriteValue(s_csDriverID, "LastPos", Me.txtCurrent.Text)
                 AP.WriteValue(s_csDriverID, "NewPos", Me.txtCurrent.Text)
@@ -956,6 +979,10 @@ Public Class Form1
             Exit Sub
         Else
 
+            If Not IsNumeric(txtSteps.Text) OrElse CInt(txtSteps.Text) < 0 OrElse CInt(txtSteps.Text) > 255 Then
+                MessageBox.Show("Ensure value in steps field is a numeric value between 1 and 255.", AppName, MessageBoxButtons.OK)
+                Exit Sub
+            End If
             Focus_Out.Enabled = False
             tmr_ascom.Stop()
 
@@ -983,11 +1010,16 @@ Public Class Form1
             fillbuffer(82, 0, Val(Me.txtSteps.Text), freq, fspeed, swap)
             _write1 = AHid_Write(_OBS_OUT_PIPE, BufferOut, _repSize1, written)
             emptybuffer()
-            Do Until RespCode = 33
+            Do Until RespCode = 33 Or _write1 <> AHID_OK
                 Application.DoEvents()
+                Threading.Thread.Sleep(10)
             Loop
 
-            txtCurrent.Text = CStr(CInt(txtCurrent.Text) + CInt(txtSteps.Text))
+            If _write1 <> AHID_OK Then
+                MessageBox.Show("Error communicating with device.", AppName, MessageBoxButtons.OK)
+            Else
+                txtCurrent.Text = CStr(CInt(txtCurrent.Text) + CInt(txtSteps.Text))
+            End If
             If controller = 1 Then
                 AP.WriteValue(s_csDriverID, "LastPos", Me.txtCurrent.Text)
                 AP.WriteValue(s_csDriverID, "NewPos", Me.txtCurrent.Text)
@@ -1100,13 +1132,19 @@ Public Class Form1
                 emptybuffer()
 
                 ' The text box shows the target at once, but LastPos and NewPos go to the profile
-                ' only after the device replies 33.
+                ' only after the device replies 33, or the command could not be written.
                 txtCurrent.Text = CStr(newpos)
 
                 Threading.Thread.Sleep(50)
-                Do Until RespCode = 33
+                Do Until RespCode = 33 Or _write1 <> AHID_OK
                     Application.DoEvents()
+                    Threading.Thread.Sleep(10)
                 Loop
+                ' Nothing moved if the command could not be written, so the old position stays.
+                If _write1 <> AHID_OK Then
+                    txtCurrent.Text = CStr(byCurrentPosition)
+                    MessageBox.Show("Error communicating with device.", AppName, MessageBoxButtons.OK)
+                End If
 
 
                 If controller = 1 Then
@@ -1127,15 +1165,14 @@ Public Class Form1
                 MessageBox.Show("Error communicating with device.", AppName, MessageBoxButtons.OK)
             End Try
 
+        Else
+            tmr_ascom.Start()
         End If
 
     End Sub
 
 
     Private Sub btnP1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnP1.Click
-
-        Focus_In.Enabled = False
-        Focus_Out.Enabled = False
 
         If IsNumeric(txtP1.Text) Then
             Dim RequestedPosition As Integer = Convert.ToInt32(txtP1.Text)
@@ -1145,6 +1182,8 @@ Public Class Form1
                 Exit Sub
             Else
                 Dim currentposition As Integer = Convert.ToInt32(txtCurrent.Text)
+                Focus_In.Enabled = False
+                Focus_Out.Enabled = False
                 moveto(RequestedPosition)
 
             End If
@@ -1161,9 +1200,6 @@ Public Class Form1
 
     Private Sub btnP2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnP2.Click
 
-        Focus_In.Enabled = False
-        Focus_Out.Enabled = False
-
         If IsNumeric(txtP2.Text) Then
             Dim RequestedPosition As Integer = Convert.ToInt32(txtP2.Text)
             If RequestedPosition < 0 Or RequestedPosition > 65535 Then
@@ -1171,6 +1207,8 @@ Public Class Form1
                 Exit Sub
             Else
                 Dim currentposition As Integer = Convert.ToInt32(txtCurrent.Text)
+                Focus_In.Enabled = False
+                Focus_Out.Enabled = False
                 moveto(RequestedPosition)
 
             End If
@@ -1186,9 +1224,6 @@ Public Class Form1
 
     Private Sub btnP3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnP3.Click
 
-        Focus_In.Enabled = False
-        Focus_Out.Enabled = False
-
         If IsNumeric(txtP3.Text) Then
             Dim RequestedPosition As Integer = Convert.ToInt32(txtP3.Text)
             If RequestedPosition < 0 Or RequestedPosition > 65535 Then
@@ -1196,6 +1231,8 @@ Public Class Form1
                 Exit Sub
             Else
                 Dim currentposition As Integer = Convert.ToInt32(txtCurrent.Text)
+                Focus_In.Enabled = False
+                Focus_Out.Enabled = False
                 moveto(RequestedPosition)
 
             End If
@@ -1212,9 +1249,6 @@ Public Class Form1
 
     Private Sub btnP4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnP4.Click
 
-        Focus_In.Enabled = True
-        Focus_Out.Enabled = True
-
         If IsNumeric(txtP4.Text) Then
             Dim RequestedPosition As Integer = Convert.ToInt32(txtP4.Text)
             If RequestedPosition < 0 Or RequestedPosition > 65535 Then
@@ -1222,6 +1256,8 @@ Public Class Form1
                 Exit Sub
             Else
                 Dim currentposition As Integer = Convert.ToInt32(txtCurrent.Text)
+                Focus_In.Enabled = False
+                Focus_Out.Enabled = False
                 moveto(RequestedPosition)
 
             End If

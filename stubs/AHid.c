@@ -28,7 +28,7 @@ static struct pipe pipes[MAX_PIPES];
 static unsigned char queue[MAX_QUEUED][REPORT_SIZE];
 static int queue_head, queue_count;
 static unsigned char last_report[REPORT_SIZE];
-static int licensed;
+static int licensed, silent;
 static intptr_t window;
 static Display *display;
 
@@ -48,7 +48,7 @@ static struct pipe *find_pipe(intptr_t intf)
 static void send_report(unsigned char code, const unsigned char *data, int length)
 {
     unsigned char *report = queue[(queue_head + queue_count) % MAX_QUEUED];
-    if (queue_count == MAX_QUEUED) return;
+    if (silent || queue_count == MAX_QUEUED) return;
     memset(report, 0, REPORT_SIZE);
     report[1] = code;
     memcpy(report + 2, data, length);
@@ -138,6 +138,12 @@ int AHid_Read(intptr_t intf, unsigned char *buffer, unsigned count, unsigned *re
 void AHid_TestLicense(int granted)
 {
     licensed = granted;
+}
+
+/* For tests alone: a controller that takes reports but never answers (1), or answers again (0). */
+void AHid_TestSilent(int on)
+{
+    silent = on;
 }
 
 /* For tests alone: copies the last output report written to the controller. */

@@ -35,6 +35,15 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
+    Public Sub ControllerThatNeverAnswersIsDisconnectedAgain()
+        AHid_TestSilent(1)
+        Assert.Equal({"Error communicating with device."}, Messages(Sub() Connect()))
+        Assert.Equal({"Connect", "False"}, {Form.btnConnect.Text, Value("DC1Connected")})
+        Assert.False(Form.Focus_In.Enabled Or Form.tmr_ascom.Enabled)
+        Assert.True(Form.rdoDC1.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub SecondClickDisconnectsAndLocksTheForm()
         Connect()
         Form.btnConnect.PerformClick()

@@ -20,6 +20,15 @@ Public MustInherit Class FormFixture
     Private Shared Sub AHid_TestLastReport(report As Byte())
     End Sub
 
+    ''' <summary>1 makes the controller take reports and never answer; each test starts with 0.</summary>
+    <DllImport("AHid.dll")>
+    Protected Shared Sub AHid_TestSilent(silent As Integer)
+    End Sub
+
+    <DllImport("AHid.dll")>
+    Private Shared Function AHid_Deregister(intf As IntPtr) As Integer
+    End Function
+
     Protected ReadOnly Store As New ASCOM.Utilities.Profile With {.DeviceType = "Focuser"}
     Protected Form As FendeDex.Form1
 
@@ -31,6 +40,7 @@ Public MustInherit Class FormFixture
         Dim folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "ASCOM")
         If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
         AHid_TestLicense(If(licensed, 1, 0))
+        AHid_TestSilent(0)
     End Sub
 
     Protected Sub Start()
@@ -42,6 +52,11 @@ Public MustInherit Class FormFixture
     Protected Sub Connect(Optional dc2 As Boolean = False)
         If dc2 Then Form.rdoDC2.Checked = True
         Form.btnConnect.PerformClick()
+    End Sub
+
+    ''' <summary>Gives back the form's output pipe, so that each report it writes fails as to an unplugged controller.</summary>
+    Protected Sub Unplug()
+        AHid_Deregister(Form._OBS_OUT_PIPE)
     End Sub
 
     Protected Function Value(name As String) As String
