@@ -1061,16 +1061,16 @@ Public Class Form1
 
     Private Sub moveto(ByVal newpos As Integer)
 
-        Dim pos As Integer
-        Dim hbyte As Integer
+        Dim command As Integer
+        Dim distance As Integer
         Dim hb As Byte
         Dim lb As Byte
         Dim dir As Integer
-        Dim d As Byte
-        Dim f As Byte
-        Dim s As Byte
+        Dim fspeed As Byte
+        Dim freq As Byte
+        Dim swap As Byte
         Dim written As UInteger
-        Dim byCurrentPosition As Integer
+        Dim currentPosition As Integer
 
         ' Set up the ASCOM Profile object
         Dim AP As New ASCOM.Helper.Profile
@@ -1080,32 +1080,32 @@ Public Class Form1
         tmr_ascom.Stop()
         AP.DeviceTypeV = "Focuser"
         If controller = 1 Then
-            f = CByte(AP.GetValue(s_csDriverID, "Freq"))
-            d = CByte(AP.GetValue(s_csDriverID, "FSpeed"))
+            freq = CByte(AP.GetValue(s_csDriverID, "Freq"))
+            fspeed = CByte(AP.GetValue(s_csDriverID, "FSpeed"))
         Else
-            f = CByte(AP.GetValue(s_csDriverID, "Freq2"))
-            d = CByte(AP.GetValue(s_csDriverID, "FSpeed2"))
+            freq = CByte(AP.GetValue(s_csDriverID, "Freq2"))
+            fspeed = CByte(AP.GetValue(s_csDriverID, "FSpeed2"))
         End If
         If chkSwap.Checked Then
-            s = 1
+            swap = 1
         Else
-            s = 0
+            swap = 0
         End If
 
-        byCurrentPosition = CInt(Val(txtCurrent.Text))
+        currentPosition = CInt(Val(txtCurrent.Text))
         ' dir is the target minus the current position, so its sign gives the direction. For
         ' example, current 5000 and target 4200 give -800.
-        dir = (-1 * (byCurrentPosition - newpos))
+        dir = (-1 * (currentPosition - newpos))
 
-        hbyte = Math.Abs(dir)
+        distance = Math.Abs(dir)
         ' The distance is split into two bytes for the report. For example, 800 gives hb = 3 and
         ' lb = 32, because 3 * 256 + 32 = 800. The distance must stay within 0 to 65535, or hb
         ' will not fit in a Byte.
-        hb = Int(hbyte / 256)
-        lb = hbyte - (256 * hb)
-        If hbyte < 256 Then
+        hb = Int(distance / 256)
+        lb = distance - (256 * hb)
+        If distance < 256 Then
             hb = 0
-            lb = hbyte
+            lb = distance
         End If
 
         If dir <> 0 Then
@@ -1113,10 +1113,10 @@ Public Class Form1
             If dir < 0 Then
                 ' 80 moves inward and 82 moves outward, matching the step moves in
                 ' Focus_In_MouseUp (position goes down) and Focus_Out_MouseUp (position goes up).
-                pos = 80
+                command = 80
             End If
             If dir > 0 Then
-                pos = 82
+                command = 82
             End If
             Try
                 If controller = 1 Then
@@ -1127,7 +1127,7 @@ Public Class Form1
                 RespCode = 0
                 ' The layout is command, high byte, low byte, frequency, speed, swap. The step
                 ' moves use the same layout with a high byte of 0.
-                fillbuffer(CByte(pos), hb, lb, f, d, s)
+                fillbuffer(CByte(command), hb, lb, freq, fspeed, swap)
                 _write1 = AHid_Write(_OBS_OUT_PIPE, BufferOut, _repSize1, written)
                 emptybuffer()
 
@@ -1142,7 +1142,7 @@ Public Class Form1
                 Loop
                 ' Nothing moved if the command could not be written, so the old position stays.
                 If _write1 <> AHID_OK Then
-                    txtCurrent.Text = CStr(byCurrentPosition)
+                    txtCurrent.Text = CStr(currentPosition)
                     MessageBox.Show("Error communicating with device.", AppName, MessageBoxButtons.OK)
                 End If
 
