@@ -729,9 +729,9 @@ Public Class Form1
             If IsNumeric(Result) Then
                 ' Only 1 to 100 is accepted. The trackbar allows 0, but a stored 0 leaves the
                 ' trackbar unchanged.
-                Dim FocusPositionSetting As Integer = CInt(Result)
-                If FocusPositionSetting > 0 And FocusPositionSetting <= 100 Then
-                    TrackBar1.Value = FocusPositionSetting
+                Dim FocusSpeedSetting As Integer = CInt(Result)
+                If FocusSpeedSetting > 0 And FocusSpeedSetting <= 100 Then
+                    TrackBar1.Value = FocusSpeedSetting
                     txtFSpeed.Text = TrackBar1.Value.ToString
                 End If
             End If
@@ -740,9 +740,9 @@ Public Class Form1
             Result = ""
             Result = AP.GetValue(s_csDriverID, "FSpeed2")
             If IsNumeric(Result) Then
-                Dim FocusPositionSetting As Integer = CInt(Result)
-                If FocusPositionSetting > 0 And FocusPositionSetting <= 100 Then
-                    TrackBar1.Value = FocusPositionSetting
+                Dim FocusSpeedSetting As Integer = CInt(Result)
+                If FocusSpeedSetting > 0 And FocusSpeedSetting <= 100 Then
+                    TrackBar1.Value = FocusSpeedSetting
                     txtFSpeed.Text = TrackBar1.Value.ToString
                 End If
 
@@ -754,10 +754,10 @@ Public Class Form1
             Result = ""
             Result = AP.GetValue(s_csDriverID, "Freq")
             If IsNumeric(Result) Then
-                Dim DutyCycle As Integer = CInt(Result)
+                Dim FrequencySetting As Integer = CInt(Result)
                 ' Numeric values outside 1 to 5 fall back to 3. Text that is not numeric leaves
                 ' the trackbar unchanged.
-                Select Case DutyCycle
+                Select Case FrequencySetting
                     Case 5
                         trkFreq.Value = 5
                     Case 4
@@ -776,8 +776,8 @@ Public Class Form1
             Result = ""
             Result = AP.GetValue(s_csDriverID, "Freq2")
             If IsNumeric(Result) Then
-                Dim DutyCycle As Integer = CInt(Result)
-                Select Case DutyCycle
+                Dim FrequencySetting As Integer = CInt(Result)
+                Select Case FrequencySetting
                     Case 5
                         trkFreq.Value = 5
                     Case 4
