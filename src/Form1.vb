@@ -1713,34 +1713,34 @@ Public Class Form1
         _write1 = AHid_Write(_OBS_OUT_PIPE, BufferOut, _repSize1, written)
         emptybuffer()
 
-        Dim G1 As New ASCOM.Utilities.Profile
-        G1.DeviceType = "Focuser"
+        Dim AP As New ASCOM.Utilities.Profile
+        AP.DeviceType = "Focuser"
 
         If controller = 1 Then
 
 
             If IsNumeric(txtP1.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset1", txtP1.Text)
+                AP.WriteValue(s_csDriverID, "Preset1", txtP1.Text)
 
             End If
 
             If IsNumeric(txtP2.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset2", txtP2.Text)
+                AP.WriteValue(s_csDriverID, "Preset2", txtP2.Text)
 
 
             End If
 
             If IsNumeric(txtP3.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset3", txtP3.Text)
+                AP.WriteValue(s_csDriverID, "Preset3", txtP3.Text)
 
             End If
 
             If IsNumeric(txtP4.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset4", txtP4.Text)
+                AP.WriteValue(s_csDriverID, "Preset4", txtP4.Text)
 
 
             End If
@@ -1748,22 +1748,22 @@ Public Class Form1
 
             If Me.chkSwap.Checked Then
 
-                G1.WriteValue(s_csDriverID, "RevDirs", "1")
+                AP.WriteValue(s_csDriverID, "RevDirs", "1")
             Else
-                G1.WriteValue(s_csDriverID, "RevDirs", "0")
+                AP.WriteValue(s_csDriverID, "RevDirs", "0")
 
             End If
 
             If IsNumeric(txtSteps.Text) Then
-                G1.WriteValue(s_csDriverID, "Steps", txtSteps.Text)
+                AP.WriteValue(s_csDriverID, "Steps", txtSteps.Text)
             End If
 
             If Me.rdoStep.Checked Then
 
-                G1.WriteValue(s_csDriverID, "Slewmode", "1")
+                AP.WriteValue(s_csDriverID, "Slewmode", "1")
 
             Else
-                G1.WriteValue(s_csDriverID, "Slewmode", "0")
+                AP.WriteValue(s_csDriverID, "Slewmode", "0")
 
             End If
         Else
@@ -1771,26 +1771,26 @@ Public Class Form1
 
             If IsNumeric(txtP1.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset12", txtP1.Text)
+                AP.WriteValue(s_csDriverID, "Preset12", txtP1.Text)
 
             End If
 
             If IsNumeric(txtP2.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset22", txtP2.Text)
+                AP.WriteValue(s_csDriverID, "Preset22", txtP2.Text)
 
 
             End If
 
             If IsNumeric(txtP3.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset32", txtP3.Text)
+                AP.WriteValue(s_csDriverID, "Preset32", txtP3.Text)
 
             End If
 
             If IsNumeric(txtP4.Text) Then
 
-                G1.WriteValue(s_csDriverID, "Preset42", txtP4.Text)
+                AP.WriteValue(s_csDriverID, "Preset42", txtP4.Text)
 
 
             End If
@@ -1798,22 +1798,22 @@ Public Class Form1
 
             If Me.chkSwap.Checked Then
 
-                G1.WriteValue(s_csDriverID, "RevDirs2", "1")
+                AP.WriteValue(s_csDriverID, "RevDirs2", "1")
             Else
-                G1.WriteValue(s_csDriverID, "RevDirs2", "0")
+                AP.WriteValue(s_csDriverID, "RevDirs2", "0")
 
             End If
 
             If IsNumeric(txtSteps.Text) Then
-                G1.WriteValue(s_csDriverID, "Steps2", txtSteps.Text)
+                AP.WriteValue(s_csDriverID, "Steps2", txtSteps.Text)
             End If
 
             If Me.rdoStep.Checked Then
 
-                G1.WriteValue(s_csDriverID, "Slewmode2", "1")
+                AP.WriteValue(s_csDriverID, "Slewmode2", "1")
 
             Else
-                G1.WriteValue(s_csDriverID, "Slewmode2", "0")
+                AP.WriteValue(s_csDriverID, "Slewmode2", "0")
 
             End If
         End If
