@@ -391,7 +391,6 @@ Public Class Form1
             Threading.Thread.Sleep(50)
 
             Dim i As Integer
-            Dim BufferIn(8) As Byte
 
             'Register input report
             _outputCount1 = 0
@@ -1047,12 +1046,12 @@ Public Class Form1
     ''' </summary>
     Private Function fillbuffer(ByVal b1 As Byte, Optional ByVal b2 As Byte = 0, Optional ByVal b3 As Byte = 0, Optional ByVal b4 As Byte = 0, Optional ByVal b5 As Byte = 0, Optional ByVal b6 As Byte = 0) As Boolean
 
-        BufferOut(0) = CByte(b1)
-        BufferOut(1) = CByte(b2)
-        BufferOut(2) = CByte(b3)
-        BufferOut(3) = CByte(b4)
-        BufferOut(4) = CByte(b5)
-        BufferOut(5) = CByte(b6)
+        BufferOut(0) = b1
+        BufferOut(1) = b2
+        BufferOut(2) = b3
+        BufferOut(3) = b4
+        BufferOut(4) = b5
+        BufferOut(5) = b6
 
         Return (True)
 
