@@ -565,7 +565,6 @@ Public Class Form1
         Dim Result As String
         If controller = 1 Then
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Steps")
             If IsNumeric(Result) Then
                 txtSteps.Text = Result
@@ -573,7 +572,6 @@ Public Class Form1
 
         Else
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Steps2")
             If IsNumeric(Result) Then
                 txtSteps.Text = Result
@@ -583,7 +581,6 @@ Public Class Form1
 
         If controller = 1 Then
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset1")
             If IsNumeric(Result) Then
                 txtP1.Text = Result
@@ -591,7 +588,6 @@ Public Class Form1
 
         Else
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset12")
             If IsNumeric(Result) Then
                 txtP1.Text = Result
@@ -602,7 +598,6 @@ Public Class Form1
 
         If controller = 1 Then
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset2")
             If IsNumeric(Result) Then
                 txtP2.Text = Result
@@ -610,7 +605,6 @@ Public Class Form1
 
         Else
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset22")
             If IsNumeric(Result) Then
                 txtP2.Text = Result
@@ -620,7 +614,6 @@ Public Class Form1
 
         If controller = 1 Then
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset3")
             If IsNumeric(Result) Then
                 txtP3.Text = Result
@@ -628,7 +621,6 @@ Public Class Form1
 
         Else
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset32")
             If IsNumeric(Result) Then
                 txtP3.Text = Result
@@ -638,7 +630,6 @@ Public Class Form1
 
         If controller = 1 Then
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset4")
             If IsNumeric(Result) Then
                 txtP4.Text = Result
@@ -646,7 +637,6 @@ Public Class Form1
 
         Else
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Preset42")
             If IsNumeric(Result) Then
                 txtP4.Text = Result
@@ -655,7 +645,6 @@ Public Class Form1
         End If
         If controller = 1 Then
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "LastPos")
             If IsNumeric(Result) Then
                 txtCurrent.Text = Result
@@ -663,7 +652,6 @@ Public Class Form1
 
         Else
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "LastPos2")
             If IsNumeric(Result) Then
                 txtCurrent.Text = Result
@@ -672,7 +660,6 @@ Public Class Form1
         End If
 
         If controller = 1 Then
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Slewmode")
             ' "0" selects continuous mode and "1" selects step mode. Any other value leaves the
             ' radio buttons as they are.
@@ -685,7 +672,6 @@ Public Class Form1
                 End Select
             End If
         Else
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Slewmode2")
             If Result = "1" Or Result = "0" Then
                 Select Case Result
@@ -698,7 +684,6 @@ Public Class Form1
         End If
 
         If controller = 1 Then
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "RevDirs")
             If Result = "1" Or Result = "0" Then
                 Select Case Result
@@ -709,7 +694,6 @@ Public Class Form1
                 End Select
             End If
         Else
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "RevDirs2")
             If Result = "1" Or Result = "0" Then
                 Select Case Result
@@ -723,7 +707,6 @@ Public Class Form1
 
         If controller = 1 Then
 
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "FSpeed")
             If IsNumeric(Result) Then
                 ' Only 1 to 100 is accepted. The trackbar allows 0, but a stored 0 leaves the
@@ -736,7 +719,6 @@ Public Class Form1
             End If
 
         Else
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "FSpeed2")
             If IsNumeric(Result) Then
                 Dim FocusSpeedSetting As Integer = CInt(Result)
@@ -750,7 +732,6 @@ Public Class Form1
         End If
 
         If controller = 1 Then
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Freq")
             If IsNumeric(Result) Then
                 Dim FrequencySetting As Integer = CInt(Result)
@@ -772,7 +753,6 @@ Public Class Form1
                 End Select
             End If
         Else
-            Result = ""
             Result = AP.GetValue(s_csDriverID, "Freq2")
             If IsNumeric(Result) Then
                 Dim FrequencySetting As Integer = CInt(Result)
